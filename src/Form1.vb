@@ -51,7 +51,7 @@ Public Class Form1
             Dim strDummy As String
             strDummy = doc.DocumentElement.Name
             For Each at As XmlAttribute In doc.DocumentElement.Attributes
-                strDummy = strDummy & " " & at.Name & "=" & Chr(34) & at.Value & Chr(34)
+                strDummy = strDummy & " " & at.Name & "=" & Chr(34) & ReplacePredefinedXmlEntities(at.Value) & Chr(34)
             Next
             strDummy = "<" & strDummy & ">"
             trv.Nodes.Add(New TreeNode(strDummy))
