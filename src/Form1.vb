@@ -84,6 +84,9 @@ Public Class Form1
             xNodeList = inXmlNode.ChildNodes
             For x As Integer = 0 To xNodeList.Count - 1
                 xNode = inXmlNode.ChildNodes(x)
+                ' Text, comments and other nodes have no start tag and no attributes, so only
+                ' elements get a tree node.
+                If xNode.NodeType <> XmlNodeType.Element Then Continue For
                 strDummy = xNode.Name
                 For Each at As XmlAttribute In xNode.Attributes
                     ' Attribute values are escaped here because SaveNewXml writes the node text
@@ -92,9 +95,8 @@ Public Class Form1
                 Next
 
                 inTreeNode.Nodes.Add(New TreeNode("<" & strDummy & ">"))
-                ' Index x is only valid because inTreeNode has no children before this loop, so
-                ' the node just added sits at position x.
-                tNode = inTreeNode.Nodes(x)
+                ' The node just added is the last one, as other nodes before it may have been skipped.
+                tNode = inTreeNode.Nodes(inTreeNode.Nodes.Count - 1)
                 AddNode(xNode, tNode)
             Next
         Else
@@ -181,21 +183,23 @@ Public Class Form1
         ' False overwrites an existing file. Big-endian UTF-16 matches the "utf-16" declaration
         ' written next.
         sr = New System.IO.StreamWriter(txtMergeFile.Text, False, System.Text.Encoding.BigEndianUnicode)
-        sr.WriteLine("<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-16" & Chr(34) & "?>")
-        sr.WriteLine("<" & XMLEncode(trvMaster.Nodes(0).Text) & ">")
-        ' After loading there is one root, and only its children are written between the opening
-        ' and closing root tags.
-        For Each node As TreeNode In trvMaster.Nodes
-            saveNode(node.Nodes)
-        Next
-        ' The closing tag name is the first word of the text without the brackets. "<tab
-        ' name="x">" gives "tab", and "<tab>" gives "tab>" before the trailing ">" is cut.
-        Dim d() As String = trvMaster.Nodes(0).Text.Split(" ")
-        Dim a As String = d(0).Substring(1, d(0).Length - 1)
-        If a.EndsWith(">") Then a = a.Remove(a.Length - 1, 1)
-        sr.WriteLine("</" & XMLEncode(a) & ">")
-
-        sr.Close()
+        Try
+            sr.WriteLine("<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-16" & Chr(34) & "?>")
+            sr.WriteLine("<" & XMLEncode(trvMaster.Nodes(0).Text) & ">")
+            ' After loading there is one root, and only its children are written between the opening
+            ' and closing root tags.
+            For Each node As TreeNode In trvMaster.Nodes
+                saveNode(node.Nodes)
+            Next
+            ' The closing tag name is the first word of the text without the brackets. "<tab
+            ' name="x">" gives "tab", and "<tab>" gives "tab>" before the trailing ">" is cut.
+            Dim d() As String = trvMaster.Nodes(0).Text.Split(" ")
+            Dim a As String = d(0).Substring(1, d(0).Length - 1)
+            If a.EndsWith(">") Then a = a.Remove(a.Length - 1, 1)
+            sr.WriteLine("</" & XMLEncode(a) & ">")
+        Finally
+            sr.Close()
+        End Try
         ' blnSilent lets callers save without a message box.
         If blnSilent = False Then MsgBox(txtMergeFile.Text & " done!")
     End Sub

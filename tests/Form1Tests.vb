@@ -102,7 +102,7 @@ Public Class Form1Tests
     Public Sub CommandLine_MergesTabAndSavesWithoutWindow()
         Dim result As String = Path.Combine(dir, "result.xml")
         Dim args As String = String.Format("""{0}"" ""{1}"" ""{2}"" ""{3}"" Tools 2 True", GetType(Form1).Assembly.Location,
-            WriteFile("master.xml", Master), WriteFile("new.xml", "<tab name=""Tools"" />"), result)
+            WriteFile("master.xml", Master.Replace("<tabs>", "<tabs><!-- A, B, C -->")), WriteFile("new.xml", "<tab name=""Tools"" />"), result)
         Dim p As Process = Process.Start(New ProcessStartInfo("mono", args) With {.UseShellExecute = False})
         Assert.True(p.WaitForExit(60000))
         Dim doc As New XmlDocument
