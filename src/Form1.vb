@@ -56,8 +56,7 @@ Public Class Form1
             strDummy = "<" & strDummy & ">"
             trv.Nodes.Add(New TreeNode(strDummy))
 
-            Dim node As New TreeNode
-            node = trv.Nodes(0)
+            Dim node As TreeNode = trv.Nodes(0)
 
             AddNode(doc.DocumentElement, node)
 
@@ -143,9 +142,9 @@ Public Class Form1
             Dim draggedNode As TreeNode
             Dim targetPoint As New Point(e.X, e.Y)
             ' e.X and e.Y are screen coordinates, but GetNodeAt expects client coordinates.
-            Dim p As Point = CType(trv, TreeView).PointToClient(targetPoint)
+            Dim p As Point = trv.PointToClient(targetPoint)
 
-            destination = CType(sender, TreeView).GetNodeAt(p)
+            destination = trv.GetNodeAt(p)
             draggedNode = CType(e.Data.GetData("System.Windows.Forms.TreeNode"), TreeNode)
 
             draggedNode.BackColor = Color.Red
