@@ -184,7 +184,7 @@ Public Class Form1
         sr = New System.IO.StreamWriter(txtMergeFile.Text, False, System.Text.Encoding.BigEndianUnicode)
         Try
             sr.WriteLine("<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "utf-16" & Chr(34) & "?>")
-            sr.WriteLine("<" & XMLEncode(trvMaster.Nodes(0).Text) & ">")
+            sr.WriteLine("<" & StripTagBrackets(trvMaster.Nodes(0).Text) & ">")
             ' After loading there is one root, and only its children are written between the opening
             ' and closing root tags.
             For Each node As TreeNode In trvMaster.Nodes
@@ -195,7 +195,7 @@ Public Class Form1
             Dim d() As String = trvMaster.Nodes(0).Text.Split(" ")
             Dim a As String = d(0).Substring(1, d(0).Length - 1)
             If a.EndsWith(">") Then a = a.Remove(a.Length - 1, 1)
-            sr.WriteLine("</" & XMLEncode(a) & ">")
+            sr.WriteLine("</" & StripTagBrackets(a) & ">")
         Finally
             sr.Close()
         End Try
@@ -211,14 +211,14 @@ Public Class Form1
     Private Sub saveNode(ByVal tnc As System.Windows.Forms.TreeNodeCollection)
         For Each tn As TreeNode In tnc
             If tn.Nodes.Count > 0 Then
-                sr.WriteLine("<" & XMLEncode(tn.Text) & ">")
+                sr.WriteLine("<" & StripTagBrackets(tn.Text) & ">")
                 saveNode(tn.Nodes)
                 Dim d() As String = tn.Text.Split(" ")
                 Dim a As String = d(0).Substring(1, d(0).Length - 1)
                 If a.EndsWith(">") Then a = a.Remove(a.Length - 1, 1)
-                sr.WriteLine("</" & XMLEncode(a) & ">")
+                sr.WriteLine("</" & StripTagBrackets(a) & ">")
             Else
-                sr.WriteLine("<" & XMLEncode(tn.Text) & " />")
+                sr.WriteLine("<" & StripTagBrackets(tn.Text) & " />")
             End If
         Next
     End Sub
@@ -229,14 +229,14 @@ Public Class Form1
     ''' <param name="strText">Variable im Format String, enthält den Text der konvertiert werden soll</param>
     ''' <returns>Text ohne Klammern und ohne führende und abschließende Leerzeichen</returns>
     ''' <remarks></remarks>
-    Public Function XMLEncode(ByVal strText As String) As String
+    Public Function StripTagBrackets(ByVal strText As String) As String
         ' Strips one "<", one ">" and then one "/", in that order, so "<br />" becomes "br". No
         ' characters are escaped here.
         If strText.StartsWith("<") = True Then strText = strText.Remove(0, 1)
         If strText.EndsWith(">") = True Then strText = strText.Remove(strText.Length - 1, 1)
         If strText.EndsWith("/") = True Then strText = strText.Remove(strText.Length - 1, 1)
 
-        XMLEncode = strText.Trim
+        StripTagBrackets = strText.Trim
     End Function
 
     ''' <summary>
