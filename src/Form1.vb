@@ -169,7 +169,7 @@ Public Class Form1
     ''' <param name="sender">Variable beinhaltet den eigentlichen Sender</param>
     ''' <param name="e">Variable ist vom Format EventArgs</param>
     ''' <remarks></remarks>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         SaveNewXml(False)
     End Sub
 
